@@ -285,7 +285,7 @@ Read_Input:
             System.Globalization.NumberStyles.AllowDecimalPoint Or _
             System.Globalization.NumberStyles.AllowThousands Or _
             System.Globalization.NumberStyles.AllowCurrencySymbol
-        Dim provider As System.Globalization.IFormatProvider = System.Globalization.CultureInfo.CreateSpecificCulture("de-DE")
+        Dim provider As System.IFormatProvider = System.Globalization.CultureInfo.CreateSpecificCulture("de-DE")
         Dim RetVal As Double
 
         Double.TryParse(p_String, parseStyle, provider, RetVal)

@@ -336,10 +336,10 @@ Friend Class MainDialog
     Public Sub SettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim hr As Integer
-            hr = axFormulaF735.Action
+            axFormulaF735.Action()
             ' FormulaStateClosed is 1, the state ReportState shows as disconnected.
             If axFormulaF735.CtlState = FormulaStateClosed Then
-                hr = axFormulaF735.Action
+                axFormulaF735.Action()
             End If
             ReportState(axFormulaF735.CtlState)
         Catch ex As Exception

@@ -55,6 +55,11 @@ namespace Formula {
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         int HexWrite([In()] [MarshalAs(UnmanagedType.BStr)] string FileName);
         
+        [DispId(24)]
+        [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        object get_Satellites([Optional()] [In()] [MarshalAs(UnmanagedType.Struct)] object Index);
+        
         /// <summary>
         /// Exposed as a get_ accessor taking an optional Index rather than as a plain property, so
         /// the control can return either the whole collection or a single entry. The result is a
@@ -88,6 +93,57 @@ namespace Formula {
         [DispId(-552)]
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void AboutBox();
+        
+        [DispId(1)]
+        BaudRateConstant BaudRate { get; set; }
+        
+        [DispId(2)]
+        ByteSizeConstant ByteSize { get; set; }
+        
+        [DispId(3)]
+        ParityConstant Parity { get; set; }
+        
+        [DispId(4)]
+        CommPortConstant CommPort { get; set; }
+        
+        [DispId(5)]
+        short Sleep { get; set; }
+        
+        [DispId(6)]
+        short AckTimeout { get; set; }
+        
+        [DispId(7)]
+        int State { get; set; }
+        
+        [DispId(8)]
+        int ResultCode { get; set; }
+        
+        [DispId(9)]
+        int ResultCodeExtended { get; set; }
+        
+        [DispId(10)]
+        string DeviceData { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        
+        [DispId(11)]
+        string ScanData { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        
+        [DispId(12)]
+        string ControlObjectDescription { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        
+        [DispId(13)]
+        int ControlObjectVersion { get; set; }
+        
+        [DispId(14)]
+        string ServiceObjectDescription { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        
+        [DispId(15)]
+        int ServiceObjectVersion { get; set; }
+        
+        [DispId(16)]
+        bool DataEventEnabled { get; set; }
+        
+        [DispId(26)]
+        USBConstant ConnectionType { get; set; }
     }
     
     [ComImport()]

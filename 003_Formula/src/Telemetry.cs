@@ -300,7 +300,7 @@ namespace Formula
                                 // empty. The connection point is released and both fields are
                                 // reset, which lets the next add call Init again.
                                 if(count <= 1) {
-                                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                                    ReleaseConnectionPoint();
                                     m_ConnectionPoint = null;
                                     m_aEventSinkHelpers = null;
                                 }
@@ -342,7 +342,7 @@ namespace Formula
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                                 if(count <= 1) {
-                                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                                    ReleaseConnectionPoint();
                                     m_ConnectionPoint = null;
                                     m_aEventSinkHelpers = null;
                                 }
@@ -377,7 +377,7 @@ namespace Formula
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                                 if(count <= 1) {
-                                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                                    ReleaseConnectionPoint();
                                     m_ConnectionPoint = null;
                                     m_aEventSinkHelpers = null;
                                 }
@@ -412,7 +412,7 @@ namespace Formula
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                                 if(count <= 1) {
-                                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                                    ReleaseConnectionPoint();
                                     m_ConnectionPoint = null;
                                     m_aEventSinkHelpers = null;
                                 }
@@ -478,6 +478,47 @@ namespace Formula
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
         [DispId(-552)]
         virtual public extern void AboutBox();
+        [DispId(24)]
+        [return: MarshalAs(UnmanagedType.Struct)]
+        virtual public extern Object get_Satellites([Optional, MarshalAs(UnmanagedType.Struct)] Object Index);
+        [DispId(1)]
+        virtual public extern BaudRateConstant BaudRate { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(2)]
+        virtual public extern ByteSizeConstant ByteSize { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(3)]
+        virtual public extern ParityConstant Parity { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(4)]
+        virtual public extern CommPortConstant CommPort { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(5)]
+        virtual public extern short Sleep { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(6)]
+        virtual public extern short AckTimeout { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(7)]
+        virtual public extern int State { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(8)]
+        virtual public extern int ResultCode { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(9)]
+        virtual public extern int ResultCodeExtended { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(10)]
+        virtual public extern String DeviceData { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(11)]
+        virtual public extern String ScanData { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(12)]
+        virtual public extern String ControlObjectDescription { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(13)]
+        virtual public extern int ControlObjectVersion { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(14)]
+        virtual public extern String ServiceObjectDescription { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall)] [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(15)]
+        virtual public extern int ServiceObjectVersion { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(16)]
+        virtual public extern bool DataEventEnabled { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(26)]
+        virtual public extern USBConstant ConnectionType { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        virtual public extern event _DCyvotix32Events_ErrorEventEventHandler ErrorEvent;
+        virtual public extern event _DCyvotix32Events_DataEventEventHandler DataEvent;
+        virtual public extern event _DCyvotix32Events_OutputCompleteEventEventHandler OutputCompleteEvent;
+        virtual public extern event _DCyvotix32Events_StatusUpdateEventEventHandler StatusUpdateEvent;
     }
     #endregion
 
@@ -617,6 +658,53 @@ namespace Formula
         [DispId(28)]
         [return: MarshalAs(UnmanagedType.BStr)]
         String DirectIORead([MarshalAs(UnmanagedType.BStr)] String Data);
+    }
+
+    /// <summary>
+    /// Coclass interfaces: each names its class and adds nothing to its dispatch interface.
+    /// </summary>
+    [ComImport]
+    [Guid("BFB64409-8D5A-11CF-B0E7-02608C3C80ED")]
+    [CoClass(typeof(FormulaClass))]
+    public interface Formula : _DCyvotix32, _DCyvotix32Events_Event {
+    }
+
+    [ComImport]
+    [Guid("3E96CBA3-93B4-11CF-B0E7-02608C3C80ED")]
+    [CoClass(typeof(SatClass))]
+    public interface Sat : _DSat {
+    }
+
+    [ComImport]
+    [Guid("2AC17346-9225-11CF-B0E7-02608C3C80ED")]
+    [CoClass(typeof(TermClass))]
+    public interface Term : _DTerm {
+    }
+
+    [ComImport]
+    [Guid("3E96CBA0-93B4-11CF-B0E7-02608C3C80ED")]
+    [CoClass(typeof(SatsClass))]
+    public interface Sats : _DSats {
+    }
+
+    [ComImport]
+    [Guid("2AC17343-9225-11CF-B0E7-02608C3C80ED")]
+    [CoClass(typeof(TermsClass))]
+    public interface Terms : _DTerms {
+    }
+
+    /// <summary>
+    /// The control's events as .NET events. The runtime hands a subscription to
+    /// _DCyvotix32Events_EventProvider, which advises a sink at the control's connection point.
+    /// </summary>
+    [ComEventInterface(typeof(_DCyvotix32Events), typeof(_DCyvotix32Events_EventProvider))]
+    [TypeLibType(TypeLibTypeFlags.FHidden)]
+    [ComVisible(false)]
+    public interface _DCyvotix32Events_Event {
+        event _DCyvotix32Events_ErrorEventEventHandler ErrorEvent;
+        event _DCyvotix32Events_DataEventEventHandler DataEvent;
+        event _DCyvotix32Events_OutputCompleteEventEventHandler OutputCompleteEvent;
+        event _DCyvotix32Events_StatusUpdateEventEventHandler StatusUpdateEvent;
     }
 
     #endregion

@@ -602,4 +602,13 @@ namespace BraroLor.MyLicenseDLL
             }
         }
     } // Class MyLicenseDLL
+
+    // Statuscodes der Lizenz, wie GetStatusCode sie liefert
+    public enum statusCodeEnum
+    {
+        licExpired = 1,     // abgelaufen
+        licNo_rejected = 2, // ungültig
+        licNoInternet = 3,  // Fehler bei der Validierung
+        licInvalid = 4      // noch Testversion
+    }
 }

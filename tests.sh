@@ -11,7 +11,7 @@ results=$(mktemp -d)
 status=0
 for assembly in */tests/bin/Debug/net48/*.Tests.dll; do
     name=$(basename "$assembly" .dll)
-    HOME=$(mktemp -d) MONO_IOMAP=all xvfb-run -a mono "$runner" "$assembly" \
+    HOME=$(mktemp -d) MONO_IOMAP=all timeout 900 xvfb-run -a mono "$runner" "$assembly" \
         -parallel none -noappdomain -xml "$results/$name.xml" || status=1
 done
 python3 - "$results" <<'PY' || status=1

@@ -249,8 +249,8 @@ Friend Class MainDialog
 
 
     End Sub
-    Private Sub axFormulaF735_ErrorEvent(ByVal ResultCode As Long, ByVal ResultCodeExtended As Long, ByVal ErrorLocus As Long, ByVal ErrorResponse As Long)
-        MsgBox("Error Formula: " & ResultCode.ToString & vbCrLf & ResultCodeExtended.ToString)
+    Private Sub axFormulaF735_ErrorEvent(ByVal sender As System.Object, ByVal e As AxFormula._DCyvotix32Events_ErrorEventEvent) Handles axFormulaF735.ErrorEvent
+        MsgBox("Error Formula: " & e.resultCode.ToString & vbCrLf & e.resultCodeExtended.ToString)
     End Sub
 
     Private Sub axFormulaF735_OutputCompleteEvent(ByVal sender As System.Object, ByVal e As AxFormula._DCyvotix32Events_OutputCompleteEventEvent) Handles axFormulaF735.OutputCompleteEvent
@@ -434,7 +434,7 @@ Friend Class MainDialog
                     UGSFile.Append(CurrentFormulaData)
                 End If
             Next
-            For Each LvItem In m_RawData.Items
+            For Each LvItem In New ArrayList(m_RawData.Items)
                 If LvItem.SubItems(3).Text = CurrentKommissionsNr Then
                     m_RawData.Items.Remove(LvItem)
                 End If
@@ -504,8 +504,11 @@ Friend Class MainDialog
         End If
     End Sub
     Public Sub GetTestData()
-
-
+        ' Each line of the chosen file goes to the DataEvent handler like a record from the device.
+        t_DataFile = New Testdaten()
+        For i As Integer = 1 To t_DataFile.Count()
+            axFormulaF735_DataEvent(Nothing, Nothing)
+        Next
     End Sub
     ''' <summary>
     ''' These fields are strings in the order of the ListView columns.

@@ -74,7 +74,7 @@ Public Class UGSFile
         tmp.m_KDNr = p_KDNr
         tmp.m_AuftragsNr = p_AuftragsNr
 
-        If p_AskUser Then tmp.m_Filename = DialogFileSaveAs(m_UGSHome, tmp.m_Filename, ".UGS", "UGS Dateien (*.ugs)|*.ugs|Alle Dateien (*.*)|*.*", True).ToUpper
+        If p_AskUser Then tmp.m_Filename = DialogFileSaveAs(m_UGSHome, tmp.m_Filename, ".UGS", "UGS Dateien (*.ugs)|*.ugs|Alle Dateien (*.*)|*.*", True)
         If tmp.m_Filename.Length = 0 Then Return Nothing
         Try
             sw = New StreamWriter(tmp.m_Filename)

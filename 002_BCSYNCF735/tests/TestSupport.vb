@@ -2,7 +2,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' What the tests share: a temporary folder, the program's settings, the main window as the
-''' program builds it, message pumping and answers to message boxes.
+''' program builds it, message pumping and answers to dialogs.
 ''' </summary>
 Module TestSupport
     Public Function NewFolder() As String
@@ -12,13 +12,27 @@ Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Writes the settings under their registry names; Nothing deletes the value.
+    ''' Writes settings of the tab Allgemein under their registry names.
     ''' </summary>
     Public Sub Settings(ByVal ParamArray namesAndValues() As String)
         For i As Integer = 0 To namesAndValues.Length - 1 Step 2
-            SetRegKeyValue("Allgemein", namesAndValues(i), If(namesAndValues(i + 1), ""))
+            SetRegKeyValue("Allgemein", namesAndValues(i), namesAndValues(i + 1))
         Next
     End Sub
+
+    ''' <summary>
+    ''' Fresh settings, a scanner whose memory holds these records and a new UGS folder; returns
+    ''' the folder.
+    ''' </summary>
+    Public Function Scanner(ByVal ParamArray records() As String) As String
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\MITETOR GmbH\MITETOR-BC-Sync-Formula", False)
+        Dim folder As String = NewFolder()
+        Dim memory As String = Path.Combine(folder, "memory.txt")
+        File.WriteAllLines(memory, records)
+        Environment.SetEnvironmentVariable("FORMULA_F735_DATA", memory)
+        Settings("UGSHome", folder, "FeldIndex-Lfd.-Nr", "0", "FeldIndex-Artikel-Nr", "1", "FeldIndex-Menge", "2", "FeldIndex-Kommissions-Nr", "3")
+        Return folder
+    End Function
 
     ''' <summary>
     ''' The main window as MainDialog.Main creates it, on a windir whose system folder holds the
@@ -39,12 +53,26 @@ Module TestSupport
         Return dlg
     End Function
 
+    ''' <summary>
+    ''' Reads the settings again as the main window does after the Options dialog; the licence
+    ''' timer that GetOptions starts anew is stopped.
+    ''' </summary>
+    Public Sub ApplyOptions(ByVal dlg As MainDialog)
+        dlg.GetOptions()
+        CType(Field(dlg, "m_TimerLookupProductInfos"), Timer).Stop()
+    End Sub
+
     Public Function Field(ByVal owner As Object, ByVal name As String) As Object
         Return owner.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner)
     End Function
 
     Public Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
         Return CType(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    Public Function Rows(ByVal dlg As MainDialog) As List(Of String)
+        Return Find(Of ListView)(dlg, "m_RawData").Items.Cast(Of ListViewItem)() _
+            .Select(Function(item) String.Join(" ", item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(cell) cell.Text))).ToList()
     End Function
 
     ''' <summary>
@@ -61,17 +89,31 @@ Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Runs the action and answers each message box it shows; returns their texts.
+    ''' Runs the action and answers each dialog it shows: a message box with the answer, a file
+    ''' dialog with the file (Nothing cancels), another modal form with OK or Cancel. Returns the
+    ''' message boxes' texts.
     ''' </summary>
-    Public Function Answering(ByVal answer As DialogResult, ByVal action As Action) As List(Of String)
+    Public Function Answering(ByVal answer As DialogResult, ByVal action As Action, Optional ByVal file As String = Nothing) As List(Of String)
         Dim texts As New List(Of String)
         Dim watcher As New Timer()
         watcher.Interval = 20
         AddHandler watcher.Tick, Sub()
                                      For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                         If box.GetType().Name = "MessageBoxForm" AndAlso box.Visible AndAlso box.DialogResult = DialogResult.None Then
+                                         If Not box.Modal OrElse Not box.Visible OrElse box.DialogResult <> DialogResult.None Then Continue For
+                                         If box.GetType().Name = "MessageBoxForm" Then
                                              texts.Add(CStr(Field(box, "msgbox_text")))
                                              box.DialogResult = answer
+                                         ElseIf box.GetType().Name = "DialogForm" Then
+                                             If file Is Nothing Then
+                                                 box.DialogResult = DialogResult.Cancel
+                                             Else
+                                                 AllControls(box).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                                 CType(box.AcceptButton, Button).PerformClick()
+                                             End If
+                                         ElseIf answer = DialogResult.OK AndAlso box.AcceptButton IsNot Nothing Then
+                                             CType(box.AcceptButton, Button).PerformClick()
+                                         Else
+                                             box.DialogResult = DialogResult.Cancel
                                          End If
                                      Next
                                  End Sub
@@ -82,5 +124,9 @@ Module TestSupport
             watcher.Dispose()
         End Try
         Return texts
+    End Function
+
+    Private Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 End Module

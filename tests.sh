@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Builds every part and runs all tests: xunit's console runner under Mono inside Xvfb, each test
-# assembly in a process with a HOME of its own (Mono keeps the registry there). Ends with a line
+# assembly in a process with a HOME and a machine registry of its own. Ends with a line
 # "N passed, N failed" and exits non-zero when the build or a test fails.
 set -u
 cd "$(dirname "$0")"
@@ -11,7 +11,8 @@ results=$(mktemp -d)
 status=0
 for assembly in */tests/bin/Debug/net48/*.Tests.dll; do
     name=$(basename "$assembly" .dll)
-    HOME=$(mktemp -d) MONO_IOMAP=all timeout 900 xvfb-run -a mono "$runner" "$assembly" \
+    home=$(mktemp -d)
+    HOME=$home MONO_REGISTRY_PATH=$home/machine-registry MONO_IOMAP=all timeout 900 xvfb-run -a mono "$runner" "$assembly" \
         -parallel none -noappdomain -xml "$results/$name.xml" || status=1
 done
 python3 - "$results" <<'PY' || status=1

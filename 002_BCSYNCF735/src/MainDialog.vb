@@ -184,8 +184,8 @@ Friend Class MainDialog
             m_TimerEnabled = False
             m_Timer.Stop()
         End If
-        m_StartOnWindowsStartup = (GetRegKeyValue("Allgemein", "StartOnWindowsStartup", "Ja") = "Ja")
-        m_MinimizeOnStartup = (GetRegKeyValue("Allgemein", "MinimizeOnStartup", "Ja") = "Ja")
+        m_StartOnWindowsStartup = (GetRegKeyValue("Allgemein", "LoadOnWinStart", "Ja") = "Ja")
+        m_MinimizeOnStartup = (GetRegKeyValue("Allgemein", "IconifyMe", "Ja") = "Ja")
         m_NotifyMe = (GetRegKeyValue("Allgemein", "NotifyMe", "Ja") = "Ja")
         m_UseLogFile = (GetRegKeyValue("Allgemein", "UseLogFile", "Nein") = "Ja")
         m_FirstDataFieldIsCommission = (GetRegKeyValue("Allgemein", "ErstesDatenFeldIstKommissionsNr", "Nein") = "Ja")

@@ -235,7 +235,7 @@ Partial Public Class Options
         m_fieldValues.Items.Clear()
         ' Only non-empty fields are listed, so a list index counts non-empty fields only. It can
         ' differ from the column position in the file.
-        For currentField = 0 To currentRow.GetUpperBound(0) - 1 Step 1
+        For currentField = 0 To currentRow.GetUpperBound(0) Step 1
             ' We should not load fields twice. This might happen with formats which add an empty field
             If currentRow(currentField).Length > 0 Then
                 m_fieldValues.Items.Add(currentRow(currentField))

@@ -90,10 +90,10 @@ Module TestSupport
 
     ''' <summary>
     ''' Runs the action and answers each dialog it shows: a message box with the answer, a file
-    ''' dialog with the file (Nothing cancels), another modal form with OK or Cancel. Returns the
-    ''' message boxes' texts.
+    ''' dialog with the file (Nothing cancels), another modal form with OK or Cancel, or, given a
+    ''' list for them, by closing it and keeping it there. Returns the message boxes' texts.
     ''' </summary>
-    Public Function Answering(ByVal answer As DialogResult, ByVal action As Action, Optional ByVal file As String = Nothing) As List(Of String)
+    Public Function Answering(ByVal answer As DialogResult, ByVal action As Action, Optional ByVal file As String = Nothing, Optional ByVal shown As List(Of Form) = Nothing) As List(Of String)
         Dim texts As New List(Of String)
         Dim watcher As New Timer()
         watcher.Interval = 20
@@ -110,6 +110,9 @@ Module TestSupport
                                                  AllControls(box).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
                                                  CType(box.AcceptButton, Button).PerformClick()
                                              End If
+                                         ElseIf shown IsNot Nothing AndAlso Not shown.Contains(box) Then
+                                             shown.Add(box)
+                                             box.DialogResult = DialogResult.Cancel
                                          ElseIf answer = DialogResult.OK AndAlso box.AcceptButton IsNot Nothing Then
                                              CType(box.AcceptButton, Button).PerformClick()
                                          Else

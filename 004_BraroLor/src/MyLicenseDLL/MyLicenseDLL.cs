@@ -104,7 +104,7 @@ namespace BraroLor.MyLicenseDLL
 
             // Online-Hilfe-Adresse aus der Registry holen
 
-            m_OnlineHelpURL = GetRegKeyValue("System", "OnlineUpdateURL");
+            m_OnlineHelpURL = GetRegKeyValue("System", "OnlineHelpURL");
 
             // OnlineHelpURL-Key gefunden ?
             if (m_OnlineHelpURL.Length == 0)

@@ -12,7 +12,7 @@ status=0
 for assembly in */tests/bin/Debug/net48/*.Tests.dll; do
     name=$(basename "$assembly" .dll)
     home=$(mktemp -d)
-    HOME=$home MONO_REGISTRY_PATH=$home/machine-registry MONO_IOMAP=all timeout 900 xvfb-run -a mono "$runner" "$assembly" \
+    HOME=$home MONO_REGISTRY_PATH=$home/machine-registry MONO_IOMAP=all timeout 300 xvfb-run -a mono "$runner" "$assembly" \
         -parallel none -noappdomain -xml "$results/$name.xml" || status=1
 done
 python3 - "$results" <<'PY' || status=1

@@ -43,6 +43,11 @@ Public Class LicenceTests
         File.WriteAllText(server.VersionFile, "1.0.1.0")
     End Sub
 
+    Private Sub OnLookupInfoTimer(ByVal dlg As MainDialog)
+        dlg.OnLookupInfoTimer(Nothing, EventArgs.Empty)
+        Release(dlg)
+    End Sub
+
     Private Function Balloon(ByVal dlg As MainDialog) As String
         Return CType(Field(dlg, "m_notifyIcon"), NotifyIcon).BalloonTipText
     End Function
@@ -51,7 +56,7 @@ Public Class LicenceTests
     Public Sub TheRefusedLicenceAsksForANumberAndClosesThenANewerVersionIsOffered()
         Dim dlg As MainDialog = ShowMainDialog()
         Dim shown As New List(Of Form)
-        Dim texts As List(Of String) = Answering(DialogResult.OK, Sub() dlg.OnLookupInfoTimer(Nothing, EventArgs.Empty), Nothing, shown)
+        Dim texts As List(Of String) = Answering(DialogResult.OK, Sub() OnLookupInfoTimer(dlg), Nothing, shown)
         Assert.Equal({"Die Lizenz-Nr 'Demo' ist ungültig! Bitte kontaktieren Sie die Muster Datentechnik AG!"}, texts)
         Assert.True(dlg.IsDisposed)
         Assert.Equal("Neue Version 1.0.1.0 verfügbar", Balloon(dlg))
@@ -65,7 +70,7 @@ Public Class LicenceTests
             File.WriteAllText(server.VersionFile, version)
             Dim dlg As MainDialog = ShowMainDialog()
             CType(Field(dlg, "m_notifyIcon"), NotifyIcon).BalloonTipText = ""
-            Answering(DialogResult.OK, Sub() dlg.OnLookupInfoTimer(Nothing, EventArgs.Empty))
+            Answering(DialogResult.OK, Sub() OnLookupInfoTimer(dlg))
             balloons.Add(Balloon(dlg))
         Next
         Assert.Equal({"BCSYNCF735 ist auf dem neuesten Stand!", ""}, balloons)
@@ -80,7 +85,7 @@ Public Class LicenceTests
         Dim about As About = Assert.IsType(Of About)(Assert.Single(shown))
         Assert.Equal({"Demo", "30-Tage Testlizenz", Today.AddDays(30).ToShortDateString(), "Lizenz ungültig"},
                      {"SerNo", "LicenseOwner", "DateOfExpiration", "LicenseMessage"}.Select(Function(name) Find(Of TextBox)(about, name).Text))
-        dlg.Dispose()
+        Release(dlg)
     End Sub
 
     <Fact>

@@ -15,7 +15,7 @@ Public Class MainDialogTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        dlg.Dispose()
+        Release(dlg)
         Environment.SetEnvironmentVariable("FORMULA_F735_DATA", Nothing)
     End Sub
 

@@ -41,7 +41,7 @@ Public Class OptionsTests
             Dim names As String() = {"m_MinimizeOnStartup", "m_StartOnWindowsStartup", "m_NotifyMe", "m_UseLogFile", "m_TimerEnabled", "m_ConvertDataToUGS"}
             Assert.Equal({False, False, False, True, False, True}, names.Select(Function(name) CBool(Field(dlg, name))))
         Finally
-            dlg.Dispose()
+            Release(dlg)
         End Try
     End Sub
 
@@ -140,7 +140,7 @@ Public Class MainWindowOptionsTests
             Assert.Empty(Rows(dlg))
             Assert.Equal(1, dlg.axFormulaF735.CtlState)
         Finally
-            dlg.Dispose()
+            Release(dlg)
             Environment.SetEnvironmentVariable("FORMULA_F735_DATA", Nothing)
         End Try
     End Sub

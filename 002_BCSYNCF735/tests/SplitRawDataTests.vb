@@ -13,7 +13,7 @@ Public Class SplitRawDataTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        dlg.Dispose()
+        Release(dlg)
     End Sub
 
     Private Function Split(ByVal record As String) As String

@@ -62,6 +62,19 @@ Module TestSupport
         CType(Field(dlg, "m_TimerLookupProductInfos"), Timer).Stop()
     End Sub
 
+    ''' <summary>
+    ''' Disposes the window, also when it has closed itself, with its tray icon once its balloon is
+    ''' up: Mono's NotifyIcon, left with a balloon, crashes the process in its finalizer at exit.
+    ''' Its timers, which it does not dispose, are stopped first.
+    ''' </summary>
+    Public Sub Release(ByVal dlg As MainDialog)
+        CType(Field(dlg, "m_Timer"), Timer).Stop()
+        CType(Field(dlg, "m_TimerLookupProductInfos"), Timer).Stop()
+        Pump(300)
+        dlg.Dispose()
+        CType(Field(dlg, "m_notifyIcon"), NotifyIcon).Dispose()
+    End Sub
+
     Public Function Field(ByVal owner As Object, ByVal name As String) As Object
         Return owner.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner)
     End Function

@@ -478,6 +478,7 @@ namespace Formula
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
         [DispId(-552)]
         virtual public extern void AboutBox();
+        [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
         [DispId(24)]
         [return: MarshalAs(UnmanagedType.Struct)]
         virtual public extern Object get_Satellites([Optional, MarshalAs(UnmanagedType.Struct)] Object Index);

@@ -15,7 +15,6 @@ namespace AxFormula {
     public abstract class AxHost : Control, ISupportInitialize {
         private readonly Guid clsid;
         private object instance;
-        private AboutBoxDelegate aboutBoxDelegate;
 
         protected AxHost(string clsid) {
             this.clsid = new Guid(clsid);
@@ -29,8 +28,10 @@ namespace AxFormula {
 
         public delegate void AboutBoxDelegate();
 
+        /// <summary>
+        /// The real host keeps it for its own About box command, which nothing here calls.
+        /// </summary>
         protected void SetAboutBoxDelegate(AboutBoxDelegate d) {
-            aboutBoxDelegate = d;
         }
 
         public void BeginInit() {

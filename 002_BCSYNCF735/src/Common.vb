@@ -71,7 +71,7 @@ Module Common
 
         regkey = Registry.CurrentUser.OpenSubKey(headerkey, True)
         If Not IsNothing(regkey) Then
-            value = regkey.GetValue(parmName).ToString
+            value = regkey.GetValue(parmName, "").ToString
             If value.Length > 0 Then regkey.DeleteValue(parmName)
             regkey.Close()
         End If
@@ -242,29 +242,32 @@ Module Common
 
         ' x counts 32 KB blocks and drives the progress bar, one step per block.
         x = 1
-        ' Read the data In 32k blocks
+        Try
+            ' Read the data In 32k blocks
 Read_Input:
-        ByteRead = myBRd.Read(myBytes, 0, BufLength)
-        myBwrt.Write(myBytes, 0, ByteRead)
-        x = x + 1
+            ByteRead = myBRd.Read(myBytes, 0, BufLength)
+            myBwrt.Write(myBytes, 0, ByteRead)
+            x = x + 1
 
-        If Not IsNothing(mitetorStatusBar) Then
-            ' Once the block count passes Maximum, the bar is held at 75 instead of following x.
-            If x > mitetorStatusBar.Maximum Then
-                mitetorStatusBar.Value = 75
-            Else
-                mitetorStatusBar.Value = x
+            If Not IsNothing(mitetorStatusBar) Then
+                ' Once the block count passes Maximum, the bar is held at 75 instead of following x.
+                If x > mitetorStatusBar.Maximum Then
+                    mitetorStatusBar.Value = 75
+                Else
+                    mitetorStatusBar.Value = x
+                End If
+                mitetorStatusBar.Update()
             End If
-            mitetorStatusBar.Update()
-        End If
 
-        ' Read returns 0 only at end of stream. The zero-length write just before the loop ends
-        ' does nothing.
-        If ByteRead <> 0 Then GoTo Read_Input
-
-        myBwrt.Close()
-        myBRd.Close()
-        oStream.Close()
+            ' Read returns 0 only at end of stream. The zero-length write just before the loop ends
+            ' does nothing.
+            If ByteRead <> 0 Then GoTo Read_Input
+        Finally
+            ' A failed read closes the file, the reader and with it the response all the same.
+            myBwrt.Close()
+            myBRd.Close()
+            oStream.Close()
+        End Try
         If Not IsNothing(mitetorStatusBar) Then mitetorStatusBar.Visible = False
 
         Return strTempFile

@@ -239,7 +239,7 @@ Friend Class MainDialog
 
         ' A row is added only when no item is found for its LfdNr and the LfdNr is non-empty. The
         ' counter advances only on an add.
-        If IsNothing(m_RawData.FindItemWithText(mFormulaData.LfdNr, False, 0)) And mFormulaData.LfdNr.Length > 0 Then
+        If IsNothing(m_RawData.FindItemWithText(mFormulaData.LfdNr, False, 0, False)) And mFormulaData.LfdNr.Length > 0 Then
             m_RawData.Items.Add(ListItem)
             m_DataCounter += 1
         End If
@@ -283,6 +283,8 @@ Friend Class MainDialog
             hr = axFormulaF735.Open()
             ' Any non-zero result is a failure, and the buttons return to the idle layout.
             If hr <> 0 Then
+                ' A timer tick while the message box is open must not open the scanner again.
+                m_IsReceiving = True
                 MsgBox("Fehler: " & hr & vbCrLf & "Verbindung zum Scanner konnte nicht hergestellt werden" & vbCrLf & vbCrLf & "Bitte pr" & Chr(252) & "fen Sie die Einstellungen", MsgBoxStyle.Critical)
                 m_ReceiveData.Enabled = True
                 m_Settings.Enabled = True
@@ -300,8 +302,9 @@ Friend Class MainDialog
                 m_Terminate.Enabled = True
                 m_IsReceiving = True
                 ReportState(axFormulaF735.CtlState)
-                ' The counter restarts so generated LfdNr values begin at 1 for each session.
-                m_DataCounter = 1
+                ' Generated LfdNr values go on after the rows still listed, so they begin at 1 in an
+                ' empty list.
+                m_DataCounter = m_RawData.Items.Count + 1
                 GetTestData()
             End If
         Catch ex As Exception
@@ -468,7 +471,7 @@ Friend Class MainDialog
     End Sub
 
     Public Sub BeendenToolStripMenuItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ShowDialog()
+        Show()
         Me.Close()
     End Sub
 
@@ -557,8 +560,8 @@ Friend Class MainDialog
 
 
         If mLfdNrIndx = -1 Then
-            ' A generated LfdNr comes from m_DataCounter, which ReceiveData resets to 1 for each
-            ' session.
+            ' A generated LfdNr comes from m_DataCounter, which ReceiveData sets to follow the rows
+            ' still listed.
             mFormulaData.LfdNr = m_DataCounter.ToString
 
         Else

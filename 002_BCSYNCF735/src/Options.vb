@@ -185,9 +185,9 @@ Partial Public Class Options
             Case "Pipe"        : m_Delimiter = "|"
             Case "Feste Satzlänge" : m_Delimiter = ""
             Case " "           : DelimiterString = "Leerzeichen"
-            Case ","           : DelimiterString = "Leerzeichen"
-            Case ";"           : DelimiterString = "Leerzeichen"
-            Case "|"           : DelimiterString = "Leerzeichen"
+            Case ","           : DelimiterString = "Komma"
+            Case ";"           : DelimiterString = "Semikolon"
+            Case "|"           : DelimiterString = "Pipe"
             Case ""            : DelimiterString = "Feste Satzlänge"
             Case Else          : MsgBox("Ungültiges Trennzeichen oder ungültiger Satzaufbau", vbCritical)
         End Select
@@ -228,23 +228,34 @@ Partial Public Class Options
         Dim fields As FileIO.TextFieldParser
         Dim currentField As Integer
         fields = New FileIO.TextFieldParser(p_Filename)
-        fields.TrimWhiteSpace = True
-        fields.SetDelimiters(m_Delimiter)
-        ' Only the first record of the file is read, as a sample of the layout.
-        currentRow = fields.ReadFields()
-        m_fieldValues.Items.Clear()
-        ' Only non-empty fields are listed, so a list index counts non-empty fields only. It can
-        ' differ from the column position in the file.
-        For currentField = 0 To currentRow.GetUpperBound(0) Step 1
-            ' We should not load fields twice. This might happen with formats which add an empty field
-            If currentRow(currentField).Length > 0 Then
-                m_fieldValues.Items.Add(currentRow(currentField))
+        Try
+            fields.TrimWhiteSpace = True
+            If m_Delimiter.Length = 0 Then
+                ' Feste Satzlänge: the whole record is one field, as Split gives it to SplitRawData.
+                fields.TextFieldType = FileIO.FieldType.FixedWidth
+                fields.SetFieldWidths(-1)
+            Else
+                fields.SetDelimiters(m_Delimiter)
             End If
-        Next
-        ' This entry is always added last. FieldNamesClick selects it by Count - 1, and
-        ' FieldValuesClick finds it by its text.
-        m_fieldValues.Items.Add("<- nicht zuordnen ->")
-        fields.Close()
+            ' Only the first record of the file is read, as a sample of the layout. An empty file has
+            ' none, and the list then holds only the "nicht zuordnen" entry.
+            currentRow = fields.ReadFields()
+            If IsNothing(currentRow) Then currentRow = New String() {}
+            m_fieldValues.Items.Clear()
+            ' Only non-empty fields are listed, so a list index counts non-empty fields only. It can
+            ' differ from the column position in the file.
+            For currentField = 0 To currentRow.GetUpperBound(0) Step 1
+                ' We should not load fields twice. This might happen with formats which add an empty field
+                If currentRow(currentField).Length > 0 Then
+                    m_fieldValues.Items.Add(currentRow(currentField))
+                End If
+            Next
+            ' This entry is always added last. FieldNamesClick selects it by Count - 1, and
+            ' FieldValuesClick finds it by its text.
+            m_fieldValues.Items.Add("<- nicht zuordnen ->")
+        Finally
+            fields.Close()
+        End Try
     End Sub
 
 

@@ -10,21 +10,21 @@ Public Class Testdaten
     Private m_UpperBound As Integer
 
     Public Sub New()
-        ' Holds at most 1001 lines. More lines raise IndexOutOfRangeException, which the
-        ' IOException handler does not catch.
+        ' Room for 1001 lines at first; it doubles whenever it is full.
         ReDim m_Content(1000)
         m_Filename = DialogFileOpen("", "", ".UGS", "UGS Dateien (*.ugs)|*.ugs|Alle Dateien (*.*)|*.*")
         m_CurNdx = 0
         m_UpperBound = 0
         ' On cancel the object stays empty: Count is 0 and ReadLine returns Nothing.
         If m_Filename.Length <= 0 Then Exit Sub
+        Dim tr As TextReader = Nothing
         Try
             Dim Zeile As String
-            Dim tr As TextReader
 
             tr = New StreamReader(m_Filename)
             Zeile = tr.ReadLine
             While Not IsNothing(Zeile)
+                If m_UpperBound > m_Content.GetUpperBound(0) Then ReDim Preserve m_Content(2 * m_UpperBound)
                 m_Content(m_UpperBound) = Zeile
                 m_UpperBound += 1
                 Zeile = tr.ReadLine
@@ -33,6 +33,8 @@ Public Class Testdaten
             tr = Nothing
         Catch ex As IO.IOException
             MsgBox(ex.ToString)
+        Finally
+            If Not IsNothing(tr) Then tr.Close()
         End Try
 
     End Sub

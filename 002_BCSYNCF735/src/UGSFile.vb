@@ -109,16 +109,20 @@ Public Class UGSFile
         TMPFile = Replace(m_Filename.ToUpper, ".UGS", ".TMP")
         sw = New StreamWriter(TMPFile)
         sw.Write(Version)
-        For lvi = 0 To p_ListView.Items.Count - 1
-            ' Every row is formatted, including unchecked ones. A quantity that is not numeric in
-            ' the current culture throws even for skipped rows.
-            UGSZeile = CreateUGS_A_Satz(p_ListView.Items(lvi).SubItems(2).Text, _
-                                        p_ListView.Items(lvi).SubItems(0).Text, _
-                                        Convert.ToDouble(p_ListView.Items(lvi).SubItems(1).Text))
-            If p_ListView.Items(lvi).Checked Then sw.Write(UGSZeile)
-        Next
-
-        sw.Close()
+        Try
+            For lvi = 0 To p_ListView.Items.Count - 1
+                ' Only checked rows are formatted. A quantity that is not numeric in the current
+                ' culture throws, and the writer is closed all the same.
+                If p_ListView.Items(lvi).Checked Then
+                    UGSZeile = CreateUGS_A_Satz(p_ListView.Items(lvi).SubItems(2).Text, _
+                                                p_ListView.Items(lvi).SubItems(0).Text, _
+                                                Convert.ToDouble(p_ListView.Items(lvi).SubItems(1).Text))
+                    sw.Write(UGSZeile)
+                End If
+            Next
+        Finally
+            sw.Close()
+        End Try
         ' The original is deleted before the move, so if the move fails only the .TMP file
         ' remains.
         File.Delete(m_Filename)

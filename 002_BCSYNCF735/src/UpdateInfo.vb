@@ -60,6 +60,7 @@ Public Partial Class UpdateInfo
         '
         Dim ad As New Advertise(m_infoURL, "Versionshinweis")
         ad.ShowDialog()
+        ad.Dispose()
     End Sub
 
     '

@@ -20,6 +20,14 @@ Public Class CommonTests
     End Sub
 
     <Fact>
+    Public Sub DeleteRegKeyValueRemovesAStoredValueAndPassesOverAMissingOne()
+        SetRegKeyValue("Allgemein", "Wert", "Ja")
+        DeleteRegKeyValue("Allgemein", "Fehlt")
+        DeleteRegKeyValue("Allgemein", "Wert")
+        Assert.Equal("fehlt", GetRegKeyValue("Allgemein", "Wert", "fehlt"))
+    End Sub
+
+    <Fact>
     Public Sub FileLineCountCountsCarriageReturnsOnly()
         Dim name As String = Path.Combine(NewFolder(), "lines.txt")
         File.WriteAllText(name, "a" & vbCrLf & "b" & vbCr & "c")

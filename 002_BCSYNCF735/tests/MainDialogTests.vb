@@ -41,6 +41,10 @@ Public Class MainDialogTests
         Assert.Equal("Daten wurden erfolgreich empfangen", CType(Field(dlg, "m_notifyIcon"), NotifyIcon).BalloonTipText)
         Assert.True(Find(Of Button)(dlg, "m_SaveData").Enabled)
         Assert.Equal(1, dlg.axFormulaF735.CtlState)
+        ' A generated Lfd.-Nr goes on after the rows still listed when they were not saved.
+        Settings("FeldIndex-Lfd.-Nr", "-1")
+        Receive()
+        Assert.Equal({"1 4711 3 100", "2 4712 5 100", "3 4714 2 200", "4 4711 3 100", "5 4712 5 100", "6 4713 1 100", "7 4714 2 200"}, Rows(dlg))
     End Sub
 
     <Fact>
@@ -51,6 +55,11 @@ Public Class MainDialogTests
         File.WriteAllLines(testData, {"7 815 2 300", "8 816 1 300"})
         Receive(testData)
         Assert.Equal({"7 815 2 300", "8 816 1 300"}, Rows(dlg))
+        ' More than 1001 lines, numbered downwards: each number begins a longer one already listed.
+        dlg.ClearDisplayClick(Nothing, Nothing)
+        File.WriteAllLines(testData, Enumerable.Range(1, 1002).Reverse().Select(Function(i) i & " 815 2 300"))
+        Receive(testData)
+        Assert.Equal(1002, Rows(dlg).Count)
     End Sub
 
     <Fact>

@@ -73,6 +73,11 @@ Public Class OptionsTests
         values.SelectedIndex = 3
         Answering(DialogResult.Yes, Sub() opts.FieldValuesClick(Nothing, EventArgs.Empty))
         Assert.Equal("-1", GetRegKeyValue("Allgemein", "FeldIndex-Menge"))
+        Settings("DataDelimiter", "Feste Satzlänge")
+        Using fixedLength As New Options()
+            fixedLength.GetDataAssignment(sample)
+            Assert.Equal({"7 4711 3", "<- nicht zuordnen ->"}, Find(Of ListBox)(fixedLength, "m_FieldValues").Items.Cast(Of String)())
+        End Using
     End Sub
 
     <Fact>
@@ -173,6 +178,9 @@ Public Class MainWindowOptionsTests
         Assert.False(dlg.Visible)
         dlg.AnzeigenToolStripMenuItemClick(Nothing, EventArgs.Empty)
         dlg.CloseClicked(Nothing, EventArgs.Empty)
+        Assert.True(dlg.IsDisposed)
+        dlg = ShowMainDialog()
+        dlg.BeendenToolStripMenuItemClick(Nothing, EventArgs.Empty)
         Assert.True(dlg.IsDisposed)
     End Sub
 End Class

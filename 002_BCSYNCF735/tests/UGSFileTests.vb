@@ -20,4 +20,22 @@ Public Class UGSFileTests
         Assert.Equal("V " & Now.ToString("yyMMdd") & "10088", header.TrimEnd())
         Assert.Equal(103, header.Length)
     End Sub
+
+    <Fact>
+    Public Sub SaveWritesTheCheckedRowsAndPassesOverTheUncheckedOnes()
+        ' Save upper-cases the file's path, so the file is given by an upper-case path in the current folder.
+        Dim current As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = NewFolder()
+        Try
+            Directory.CreateDirectory("UGS")
+            File.WriteAllText("UGS/100_1.ugs", "V 261216100" & vbNewLine)
+            Dim list As New ListView()
+            list.Items.Add(New ListViewItem({"4711", "2", "12"})).Checked = True
+            list.Items.Add(New ListViewItem({"4712", "", ""}))
+            Call New UGSFile("UGS/100_1.ugs").Save(list)
+            Assert.Equal({"V 261216100", "A 12  4711             00002000          "}, File.ReadAllLines("UGS/100_1.UGS"))
+        Finally
+            Environment.CurrentDirectory = current
+        End Try
+    End Sub
 End Class

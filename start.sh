@@ -10,4 +10,4 @@ mono stubs/LicenseServer/bin/Debug/net48/LicenseServer.exe "$port" &
 server=$!
 trap 'kill $server' EXIT
 until (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null; do sleep 0.2; done
-mono 002_BCSYNCF735/src/bin/Debug/net48/BCSYNCF735.exe
+mono BCSYNCF735/src/bin/Debug/net48/BCSYNCF735.exe

@@ -363,24 +363,21 @@ namespace AxFormula {
             if ((this.ocx == null)) {
                 throw new AxHost.InvalidActiveXStateException("Open", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int returnValue = this.ocx.Open();
-            return returnValue;
+            return this.ocx.Open();
         }
         
         public virtual int Close() {
             if ((this.ocx == null)) {
                 throw new AxHost.InvalidActiveXStateException("Close", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int returnValue = this.ocx.Close();
-            return returnValue;
+            return this.ocx.Close();
         }
         
         public virtual int HexWrite(string fileName) {
             if ((this.ocx == null)) {
                 throw new AxHost.InvalidActiveXStateException("HexWrite", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int returnValue = this.ocx.HexWrite(fileName);
-            return returnValue;
+            return this.ocx.HexWrite(fileName);
         }
         
         /// <summary>
@@ -393,14 +390,12 @@ namespace AxFormula {
             }
             object[] paramsArray = new object[] {
                     System.Reflection.Missing.Value};
-            Type t = typeof(_DCyvotix32);
             // Assumes _DCyvotix32 declares exactly one method with this name. A second overload
             // would make GetMethod throw AmbiguousMatchException.
-            MethodInfo m = t.GetMethod("get_Satellites");
+            MethodInfo m = typeof(_DCyvotix32).GetMethod("get_Satellites");
             // Invoke wraps any exception from the control in TargetInvocationException. The typed
             // overloads throw the control's exception directly.
-            object returnValue = ((object)(m.Invoke(this.ocx, paramsArray)));
-            return returnValue;
+            return m.Invoke(this.ocx, paramsArray);
         }
         
         /// <summary>
@@ -411,8 +406,7 @@ namespace AxFormula {
             if ((this.ocx == null)) {
                 throw new AxHost.InvalidActiveXStateException("get_Satellites", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            object returnValue = this.ocx.get_Satellites(index);
-            return returnValue;
+            return this.ocx.get_Satellites(index);
         }
         
         public virtual object get_Terminals() {
@@ -421,18 +415,15 @@ namespace AxFormula {
             }
             object[] paramsArray = new object[] {
                     System.Reflection.Missing.Value};
-            Type t = typeof(_DCyvotix32);
-            MethodInfo m = t.GetMethod("get_Terminals");
-            object returnValue = ((object)(m.Invoke(this.ocx, paramsArray)));
-            return returnValue;
+            MethodInfo m = typeof(_DCyvotix32).GetMethod("get_Terminals");
+            return m.Invoke(this.ocx, paramsArray);
         }
         
         public virtual object get_Terminals(object index) {
             if ((this.ocx == null)) {
                 throw new AxHost.InvalidActiveXStateException("get_Terminals", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            object returnValue = this.ocx.get_Terminals(index);
-            return returnValue;
+            return this.ocx.get_Terminals(index);
         }
         
         public virtual void Action() {
@@ -452,12 +443,10 @@ namespace AxFormula {
             }
             object[] paramsArray = new object[] {
                     System.Reflection.Missing.Value};
-            Type t = typeof(_DCyvotix32);
-            MethodInfo m = t.GetMethod("Load");
+            MethodInfo m = typeof(_DCyvotix32).GetMethod("Load");
             // The unboxing cast requires the call to return a boxed int. Any other type throws
             // InvalidCastException.
-            int returnValue = ((int)(m.Invoke(this.ocx, paramsArray)));
-            return returnValue;
+            return (int)m.Invoke(this.ocx, paramsArray);
         }
         
         /// <summary>
@@ -468,8 +457,7 @@ namespace AxFormula {
             if ((this.ocx == null)) {
                 throw new AxHost.InvalidActiveXStateException("Load", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int returnValue = this.ocx.Load(path);
-            return returnValue;
+            return this.ocx.Load(path);
         }
         
         public virtual int Save() {
@@ -478,26 +466,22 @@ namespace AxFormula {
             }
             object[] paramsArray = new object[] {
                     System.Reflection.Missing.Value};
-            Type t = typeof(_DCyvotix32);
-            MethodInfo m = t.GetMethod("Save");
-            int returnValue = ((int)(m.Invoke(this.ocx, paramsArray)));
-            return returnValue;
+            MethodInfo m = typeof(_DCyvotix32).GetMethod("Save");
+            return (int)m.Invoke(this.ocx, paramsArray);
         }
         
         public virtual int Save(object path) {
             if ((this.ocx == null)) {
                 throw new AxHost.InvalidActiveXStateException("Save", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int returnValue = this.ocx.Save(path);
-            return returnValue;
+            return this.ocx.Save(path);
         }
         
         public virtual bool FindDevice(short iD) {
             if ((this.ocx == null)) {
                 throw new AxHost.InvalidActiveXStateException("FindDevice", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool returnValue = this.ocx.FindDevice(iD);
-            return returnValue;
+            return this.ocx.FindDevice(iD);
         }
         
         public virtual void AboutBox() {

@@ -211,31 +211,31 @@ namespace Formula
         #region _DCyvotix32Events Members
         public _DCyvotix32Events_ErrorEventEventHandler m_ErrorEventDelegate;
         /// <summary>
-        /// responseStatus is passed by ref, so a value the handler assigns goes back to the control
+        /// ErrorResponse is passed by ref, so a value the handler assigns goes back to the control
         /// as the result of the callback.
         /// </summary>
-        public void ErrorEvent(int mystatus, int Address, int pollResponse, ref int responseStatus) {
+        public void ErrorEvent(int ResultCode, int ResultCodeExtended, int ErrorLocus, ref int ErrorResponse) {
             // Null when this helper was advised for a different event, so the call is dropped.
             if(m_ErrorEventDelegate != null)
-                m_ErrorEventDelegate(mystatus, Address, pollResponse, ref responseStatus);
+                m_ErrorEventDelegate(ResultCode, ResultCodeExtended, ErrorLocus, ref ErrorResponse);
         }
 
         public _DCyvotix32Events_DataEventEventHandler m_DataEventDelegate;
-        public void DataEvent(short Status) {
+        public void DataEvent(short OutputID) {
             if(m_DataEventDelegate != null)
-                m_DataEventDelegate(Status);
+                m_DataEventDelegate(OutputID);
         }
 
         public _DCyvotix32Events_OutputCompleteEventEventHandler m_OutputCompleteEventDelegate;
-        public void OutputCompleteEvent(short Status) {
+        public void OutputCompleteEvent(short OutputID) {
             if(m_OutputCompleteEventDelegate != null)
-                m_OutputCompleteEventDelegate(Status);
+                m_OutputCompleteEventDelegate(OutputID);
         }
 
         public _DCyvotix32Events_StatusUpdateEventEventHandler m_StatusUpdateEventDelegate;
-        public void StatusUpdateEvent(short Status) {
+        public void StatusUpdateEvent(short OutputID) {
             if(m_StatusUpdateEventDelegate != null)
-                m_StatusUpdateEventDelegate(Status);
+                m_StatusUpdateEventDelegate(OutputID);
         }
         #endregion
     }
@@ -259,10 +259,8 @@ namespace Formula
         /// still has advised helpers.
         /// </summary>
         private void Init() {
-            IConnectionPoint connectionPoint = null;
             Guid eventsGuid = new Guid("BFB6440A-8D5A-11CF-B0E7-02608C3C80ED");
-            m_ConnectionPointContainer.FindConnectionPoint(ref eventsGuid, out connectionPoint);
-            m_ConnectionPoint = connectionPoint;
+            m_ConnectionPointContainer.FindConnectionPoint(ref eventsGuid, out m_ConnectionPoint);
             m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -274,12 +272,10 @@ namespace Formula
                     if(m_ConnectionPoint == null)
                         Init();
                     _DCyvotix32Events_SinkHelper helper = new _DCyvotix32Events_SinkHelper();
-                    int cookie = 0;
                     // If Advise throws, the helper is never added, so there is no cookie to
                     // unadvise. A callback that arrives before the delegate is stored on the next
-                    // lines is dropped, because the delegate is still null.
-                    m_ConnectionPoint.Advise(helper, out cookie);
-                    helper.m_dwCookie = cookie;
+                    // line is dropped, because the delegate is still null.
+                    m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_ErrorEventDelegate = value;
                     m_aEventSinkHelpers.Add(helper);
                 }
@@ -325,9 +321,7 @@ namespace Formula
                     if(m_ConnectionPoint == null)
                         Init();
                     _DCyvotix32Events_SinkHelper helper = new _DCyvotix32Events_SinkHelper();
-                    int cookie = 0;
-                    m_ConnectionPoint.Advise(helper, out cookie);
-                    helper.m_dwCookie = cookie;
+                    m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_DataEventDelegate = value;
                     m_aEventSinkHelpers.Add(helper);
                 }
@@ -360,9 +354,7 @@ namespace Formula
                     if(m_ConnectionPoint == null)
                         Init();
                     _DCyvotix32Events_SinkHelper helper = new _DCyvotix32Events_SinkHelper();
-                    int cookie = 0;
-                    m_ConnectionPoint.Advise(helper, out cookie);
-                    helper.m_dwCookie = cookie;
+                    m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_OutputCompleteEventDelegate = value;
                     m_aEventSinkHelpers.Add(helper);
                 }
@@ -395,9 +387,7 @@ namespace Formula
                     if(m_ConnectionPoint == null)
                         Init();
                     _DCyvotix32Events_SinkHelper helper = new _DCyvotix32Events_SinkHelper();
-                    int cookie = 0;
-                    m_ConnectionPoint.Advise(helper, out cookie);
-                    helper.m_dwCookie = cookie;
+                    m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_StatusUpdateEventDelegate = value;
                     m_aEventSinkHelpers.Add(helper);
                 }

@@ -185,7 +185,7 @@ Partial Class Options
         Me.m_FirstDataFieldIsCommission.TabIndex = 13
         Me.m_FirstDataFieldIsCommission.Text = "&Erstes Datenfeld im Scanner enthält eine Kommissions-Nr."
         Me.m_FirstDataFieldIsCommission.UseVisualStyleBackColor = True
-        AddHandler Me.m_FirstDataFieldIsCommission.MouseClick, AddressOf Me.FirstDataFieldIsTextMouseClick
+        AddHandler Me.m_FirstDataFieldIsCommission.MouseClick, AddressOf Me.FirstDataFieldIsCommissionMouseClick
         '
         'TabControl
         '

@@ -22,7 +22,7 @@ Partial Public Class Options
         m_ConvertDataToUGS.Checked = (GetRegKeyValue("Allgemein", "ConvertDataToUGS", "Nein") = "Ja")
         ' An empty name means no sample scanner file has been chosen yet.
         m_Filename = ""
-        m_Delimiter = getRegKeyValue("Allgemein", "DataDelimiter", "Leerzeichen")
+        m_Delimiter = GetRegKeyValue("Allgemein", "DataDelimiter", "Leerzeichen")
         ' No list item is selected yet, so the name loaded from the registry is used. The list is
         ' not focused, so no file dialog opens here.
         DelimiterListClick(Nothing,Nothing)
@@ -68,7 +68,7 @@ Partial Public Class Options
     ''' loads the stored value.
     ''' </summary>
     Public Sub M_MinimizeOnStartupCheckedChanged(sender As Object, e As System.EventArgs)
-        If M_MinimizeOnStartup.Checked Then
+        If m_MinimizeOnStartup.Checked Then
             SetRegKeyValue("Allgemein", "IconifyMe", "Ja")
         Else
             SetRegKeyValue("Allgemein", "IconifyMe", "Nein")
@@ -99,7 +99,7 @@ Partial Public Class Options
 
 
     Public Sub M_TimeIntervallChanged(sender As Object, e As System.EventArgs)
-        SetRegKeyValue("Allgemein", "TimeIntervall", M_TimeIntervall.Text)
+        SetRegKeyValue("Allgemein", "TimeIntervall", m_TimeIntervall.Text)
     End Sub
 
     
@@ -122,7 +122,7 @@ Partial Public Class Options
 
 
     Public Sub NotifyMeCheckedChanged(sender As Object, e As System.EventArgs)
-        If M_NotifyMe.Checked Then
+        If m_NotifyMe.Checked Then
             SetRegKeyValue("Allgemein", "NotifyMe", "Ja")
         Else
             SetRegKeyValue("Allgemein", "NotifyMe", "Nein")
@@ -131,7 +131,7 @@ Partial Public Class Options
 
 
     Public Sub ConvertDataToUGSClick(sender As Object, e As System.EventArgs)
-        If M_ConvertDataToUGS.Checked Then
+        If m_ConvertDataToUGS.Checked Then
             SetRegKeyValue("Allgemein", "ConvertDataToUGS", "Ja")
         Else
             SetRegKeyValue("Allgemein", "ConvertDataToUGS", "Nein")
@@ -157,8 +157,8 @@ Partial Public Class Options
     ''' Setting Checked from code does not raise MouseClick, so the registry value of the other
     ''' option is written explicitly here.
     ''' </summary>
-    Public Sub FirstDataFieldIsTextMouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs)
-        If M_FirstDataFieldIsCommission.Checked Then
+    Public Sub FirstDataFieldIsCommissionMouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+        If m_FirstDataFieldIsCommission.Checked Then
             SetRegKeyValue("Allgemein", "ErstesDatenFeldIstKommissionsNr", "Ja")
             SetRegKeyValue("Allgemein", "FirstTwoDigitsIsKommission", "Nein") 
             m_FirstTwoDigitsIsKommission.Checked = False
@@ -215,7 +215,7 @@ Partial Public Class Options
                     GetDataAssignment(m_Filename)
                 End If
             Else
-                getDataAssignment(m_Filename)
+                GetDataAssignment(m_Filename)
             End If
         End If
     End Sub
@@ -241,18 +241,18 @@ Partial Public Class Options
             ' none, and the list then holds only the "nicht zuordnen" entry.
             currentRow = fields.ReadFields()
             If IsNothing(currentRow) Then currentRow = New String() {}
-            m_fieldValues.Items.Clear()
+            m_FieldValues.Items.Clear()
             ' Only non-empty fields are listed, so a list index counts non-empty fields only. It can
             ' differ from the column position in the file.
             For currentField = 0 To currentRow.GetUpperBound(0) Step 1
                 ' We should not load fields twice. This might happen with formats which add an empty field
                 If currentRow(currentField).Length > 0 Then
-                    m_fieldValues.Items.Add(currentRow(currentField))
+                    m_FieldValues.Items.Add(currentRow(currentField))
                 End If
             Next
             ' This entry is always added last. FieldNamesClick selects it by Count - 1, and
             ' FieldValuesClick finds it by its text.
-            m_fieldValues.Items.Add("<- nicht zuordnen ->")
+            m_FieldValues.Items.Add("<- nicht zuordnen ->")
         Finally
             fields.Close()
         End Try
@@ -298,7 +298,7 @@ Partial Public Class Options
         Else
             ' A stored index beyond the current list is reset to unassigned, and the "nicht
             ' zuordnen" entry is selected instead.
-            If selectedValue >= m_FieldValues.Items.Count Then
+            If SelectedValue >= m_FieldValues.Items.Count Then
                 m_FieldValues.SelectedIndex = m_FieldValues.Items.Count - 1
                 SetRegKeyValue("Allgemein", "FeldIndex-" + SelectedItem, "-1")
             Else

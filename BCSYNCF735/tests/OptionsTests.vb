@@ -92,7 +92,7 @@ Public Class OptionsTests
     Public Sub TheTwoKommissionOptionsExcludeEachOther()
         Toggle("m_FirstTwoDigitsIsKommission", True, AddressOf opts.FirstTwoDigitsIsKommissionClick)
         Control(Of CheckBox)("m_FirstDataFieldIsCommission").Checked = True
-        opts.FirstDataFieldIsTextMouseClick(Nothing, Nothing)
+        opts.FirstDataFieldIsCommissionMouseClick(Nothing, Nothing)
         Assert.False(Control(Of CheckBox)("m_FirstTwoDigitsIsKommission").Checked)
         Assert.Equal("Nein", GetRegKeyValue("Allgemein", "FirstTwoDigitsIsKommission"))
         Toggle("m_FirstTwoDigitsIsKommission", True, AddressOf opts.FirstTwoDigitsIsKommissionClick)

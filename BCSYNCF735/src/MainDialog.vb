@@ -114,7 +114,7 @@ Friend Class MainDialog
         End If
     End Sub
 
-    Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub MainDialog_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Try
             ' m_UGSHome is already set by GetOptions in the constructor, before Load fires.
             LoadSettings(Nothing, Nothing)
@@ -282,7 +282,7 @@ Friend Class MainDialog
             Dim hr As Long
             hr = axFormulaF735.Open()
             ' Any non-zero result is a failure, and the buttons return to the idle layout.
-            If hr <> 0 Then
+            If hr <> FormulaSuccess Then
                 ' A timer tick while the message box is open must not open the scanner again.
                 m_IsReceiving = True
                 MsgBox("Fehler: " & hr & vbCrLf & "Verbindung zum Scanner konnte nicht hergestellt werden" & vbCrLf & vbCrLf & "Bitte pr" & Chr(252) & "fen Sie die Einstellungen", MsgBoxStyle.Critical)
@@ -338,7 +338,6 @@ Friend Class MainDialog
     End Sub
     Public Sub SettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            Dim hr As Integer
             axFormulaF735.Action()
             ' FormulaStateClosed is 1, the state ReportState shows as disconnected.
             If axFormulaF735.CtlState = FormulaStateClosed Then
@@ -353,21 +352,21 @@ Friend Class MainDialog
     Public Sub ReportState(ByVal p_State As Integer, Optional ByVal p_PrefixMsg As String = "", Optional ByVal p_PostfixMsg As String = "")
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(MainDialog))
 
-        ' State 1 means disconnected, 2 connected, 3 receiving and 4 error. Any other value shows
-        ' the docking-station hint.
+        ' Idle shows as connected and Busy as receiving. Any other value shows the docking-station
+        ' hint.
         Select Case p_State
-            Case 1
+            Case Formula.StateConstant.FormulaStateClosed
                 m_StatusText.Text = "Verbindung zum Scanner getrennt."
                 m_notifyIcon.Icon = CType(resources.GetObject("mitetor_gr"), Icon)
-            Case 2
+            Case Formula.StateConstant.FormulaStateIdle
                 ' The enum name prefixes are stripped for display, so a value named
                 ' FormulaBaud9600 shows as 9600.
                 m_StatusText.Text = "Verbindung hergestellt. " & "(COM" & Replace(axFormulaF735.CommPort.ToString, "FormulaCommPort", "") & ": " & Replace(axFormulaF735.BaudRate.ToString, "FormulaBaud", "") & " - " & Replace(axFormulaF735.ByteSize.ToString, "FormulaByteSize", "") & " - " & Replace(axFormulaF735.Parity.ToString, "FormulaParity", "") & ")"
                 m_notifyIcon.Icon = CType(resources.GetObject("mitetor_gr"), Icon)
-            Case 3
+            Case Formula.StateConstant.FormulaStateBusy
                 m_StatusText.Text = "Scanner empfängt Daten..."
                 m_notifyIcon.Icon = CType(resources.GetObject("mitetor_g"), Icon)
-            Case 4
+            Case Formula.StateConstant.FormulaStateError
                 m_StatusText.Text = "Allgemeiner Fehler!"
                 m_notifyIcon.Icon = CType(resources.GetObject("mitetor_r"), Icon)
             Case Else

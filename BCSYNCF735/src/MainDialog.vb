@@ -5,7 +5,7 @@ Imports System.ComponentModel
 Friend Class MainDialog
     Public Sub New()
         ' This runs before InitializeComponent, so its message box appears before the form exists.
-        CheckManadatoryDLLs()
+        CheckMandatoryDLLs()
 
 
         ' This call is required by the Windows Form Designer.
@@ -65,7 +65,7 @@ Friend Class MainDialog
         Dim dlg As About = New About(mDLL.GetSerNo(), mDLL.GetOwner(), mDLL.GetExpirationDate(), mDLL.GetStatusMsg())
         dlg.ShowDialog()
     End Sub
-    Public Sub CheckManadatoryDLLs()
+    Public Sub CheckMandatoryDLLs()
         'DIM ARRAY PFADE und DATEINEN 
         Dim fileName, Pfade() As String
         Dim mPFAD As String

@@ -7,8 +7,6 @@ namespace Formula
 {
     using IConnectionPointContainer = System.Runtime.InteropServices.ComTypes.IConnectionPointContainer;
     using IConnectionPoint = System.Runtime.InteropServices.ComTypes.IConnectionPoint;
-    using Object = System.Object;
-    using String = System.String;
 
     #region Enums
     /// <summary>
